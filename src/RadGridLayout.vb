@@ -65,9 +65,8 @@ Public Class RadGridLayout
             mIconColumn.ImageAlign = System.Web.UI.WebControls.ImageAlign.Middle
             mIconColumn.ImageHeight = 24
             mIconColumn.ImageWidth = 24
-            ' With the default of -1, the width is passed through as given and is not replaced by
-            ' a fixed size.
-            mIconColumn.HeaderStyle.Width = RowIconWidth
+            ' With the default of -1, no header width is set and the grid's default width applies.
+            If RowIconWidth <> -1 Then mIconColumn.HeaderStyle.Width = RowIconWidth
             TableView.Columns.Add(mIconColumn)
         End If
 
