@@ -175,7 +175,7 @@ Public Class RadGridLayout
                     TableView.Columns.Add(mCol)
                 Case "NumericHideZero"
                     Dim mCol As New Telerik.Web.UI.GridNumericColumn
-                    mCol.DataFormatString = "{0:#,##0}"
+                    mCol.DataFormatString = "{0:#,###}"
                     mCol.UniqueName = ColNames(indx)
                     mCol.DataField = ColNames(indx)
                     mCol.ReadOnly = Not ColEditable(indx)

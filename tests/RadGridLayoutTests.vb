@@ -118,7 +118,7 @@ Public Class RadGridLayoutTests
     <InlineData("CheckBox", GetType(GridCheckBoxColumn), Nothing)>
     <InlineData("Date", GetType(GridDateTimeColumn), "{0:dd/MM/yyyy}")>
     <InlineData("Numeric", GetType(GridNumericColumn), "{0:#,##0}")>
-    <InlineData("NumericHideZero", GetType(GridNumericColumn), "{0:#,##0}")>
+    <InlineData("NumericHideZero", GetType(GridNumericColumn), "{0:#,###}")>
     <InlineData("Numeric2", GetType(GridNumericColumn), "{0:#,##0.##}")>
     <InlineData("Numeric2HideZero", GetType(GridNumericColumn), "{0:#,###.##}")>
     <InlineData("Numeric3", GetType(GridNumericColumn), "{0:#,##0.###}")>
@@ -132,6 +132,16 @@ Public Class RadGridLayoutTests
         If TypeOf col Is GridDateTimeColumn Then
             Assert.Equal(GridDateTimeColumnPickerType.DatePicker, DirectCast(col, GridDateTimeColumn).PickerType)
         End If
+    End Sub
+
+    <Theory>
+    <InlineData("NumericHideZero")>
+    <InlineData("Numeric2HideZero")>
+    <InlineData("Numeric3HideZero")>
+    Public Sub HideZeroFormatsShowZeroAsEmpty(format As String)
+        Dim col = LayOut({format}, {CShort(-1)}).Single()
+        Assert.Equal(String.Empty, String.Format(col.DataFormatString, 0))
+        Assert.Equal("1,234", String.Format(Globalization.CultureInfo.InvariantCulture, col.DataFormatString, 1234))
     End Sub
 
     <Fact>
