@@ -132,7 +132,7 @@ Public Class RadGridLayout
                     End Select
                     mCol.ItemStyle.CssClass = "RadGrid_CheckBoxItem"
 
-                    If mFirstItem Then mCol.ItemStyle.CssClass += " RadGrid_FirstItem"
+                    If mFirstItem Then mCol.ItemStyle.CssClass &= " RadGrid_FirstItem"
 
                     ' The last entry of ColNames is marked last even when it is hidden or a filler
                     ' column follows it.
@@ -165,7 +165,7 @@ Public Class RadGridLayout
                     End Select
                     mCol.ItemStyle.CssClass = "RadGrid_CheckBoxItem"
 
-                    If mFirstItem Then mCol.ItemStyle.CssClass += " RadGrid_FirstItem"
+                    If mFirstItem Then mCol.ItemStyle.CssClass &= " RadGrid_FirstItem"
 
                     If mLastItem Then
                         mCol.ItemStyle.CssClass &= " RadGrid_LastItem"
